@@ -61,6 +61,7 @@ Public Class EMR_OpVissitSumTemplate
             End If
         Catch ex As Exception
             Dim excpt As Exception = ex
+            _localGenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
             dt.Dispose()
         Finally
             dt.Dispose()
@@ -82,9 +83,9 @@ Public Class EMR_OpVissitSumTemplate
             With visitsum
                 .OtnSlno = Val(hdnOtnSlno.Value)
                 .ClmnName = getClmName(txtActTitle.Value.ToString.Trim)
-                If .OtnSlno = 0 AndAlso _opBLL.SearchColumnExist(.ClmnName) Then
+                Do While .OtnSlno = 0 AndAlso _opBLL.SearchColumnExist(.ClmnName)
                     .ClmnName = .ClmnName & "A"
-                End If
+                Loop
                 .DpCode = CmbDept.Value.Trim
                 .Description = txtActTitle.Value.ToString.Trim
                 .DisplayDesc = txtReqTitle.Value.ToString.Trim

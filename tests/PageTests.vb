@@ -30,11 +30,13 @@ Public Class PageTests
         Assert.Contains("$('#BtnClear').click();", reply)
         Assert.Equal(DoctorsRows.Concat({"3|Blood Pressure (Systolic) 2nd|BP|OPN_BLOODPRESSSYSTO|3|Number|"}), Browser.Rows(reply))
         _page.Click("BtnSave", newField)
-        Assert.Equal({"Blood Pressure (Systolic) 2nd|OPN_BLOODPRESSSYSTO|NM", "Blood Pressure (Systolic) 2nd|OPN_BLOODPRESSSYSTOA|NM"}, TestDb.Fields("GMED").Skip(2))
+        _page.Click("BtnSave", newField)
+        Assert.Equal({"Blood Pressure (Systolic) 2nd|OPN_BLOODPRESSSYSTO|NM", "Blood Pressure (Systolic) 2nd|OPN_BLOODPRESSSYSTOA|NM",
+                      "Blood Pressure (Systolic) 2nd|OPN_BLOODPRESSSYSTOAA|NM"}, TestDb.Fields("GMED").Skip(2))
 
         reply = _page.Click("BtnSave", "txtActTitle", " ", "txtReqTitle", "BP", "txtSortOrdr", "3")
         Assert.Contains("ShowError('Warning','Fill all mandatory fields')", reply)
-        Assert.Equal(4, TestDb.Fields("GMED").Length)
+        Assert.Equal(5, TestDb.Fields("GMED").Length)
     End Sub
 
     <Fact>
