@@ -333,11 +333,11 @@ Public Class emr_opvissitsumtemplate_aspx
         ' The sixth cell stays open after the control description, so the two hidden inputs added
         ' next render inside it.
         rowLiteral.SetStaticString(6, vbCrLf & "                                    ")
-        AddHandler rowLiteral.DataBinding, AddressOf __DataBind__control15
+        AddHandler rowLiteral.DataBinding, AddressOf __DataBindingRowLiteral
         Return rowLiteral
     End Function
 
-    Public Sub __DataBind__control15(ByVal sender As Object, ByVal e As EventArgs)
+    Public Sub __DataBindingRowLiteral(ByVal sender As Object, ByVal e As EventArgs)
         Dim item As RepeaterItem
         Dim rowLiteral As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
         item = CType(rowLiteral.BindingContainer, RepeaterItem)
@@ -358,11 +358,11 @@ Public Class emr_opvissitsumtemplate_aspx
         hidden.TemplateControl = Me
         DirectCast(hidden, IAttributeAccessor).SetAttribute("type", "hidden")
         hidden.ID = "hdnOtnSlnoTab"
-        AddHandler hidden.DataBinding, AddressOf __DataBinding__control16
+        AddHandler hidden.DataBinding, AddressOf __DataBindinghdnOtnSlnoTab
         Return hidden
     End Function
 
-    Public Sub __DataBinding__control16(ByVal sender As Object, ByVal e As EventArgs)
+    Public Sub __DataBindinghdnOtnSlnoTab(ByVal sender As Object, ByVal e As EventArgs)
         Dim item As RepeaterItem
         Dim hidden As HtmlInputHidden = CType(sender, HtmlInputHidden)
         item = CType(hidden.BindingContainer, RepeaterItem)
@@ -376,11 +376,11 @@ Public Class emr_opvissitsumtemplate_aspx
         hidden.TemplateControl = Me
         DirectCast(hidden, IAttributeAccessor).SetAttribute("type", "hidden")
         hidden.ID = "hdnCntrlType"
-        AddHandler hidden.DataBinding, AddressOf __DataBinding__control17
+        AddHandler hidden.DataBinding, AddressOf __DataBindinghdnCntrlType
         Return hidden
     End Function
 
-    Public Sub __DataBinding__control17(ByVal sender As Object, ByVal e As EventArgs)
+    Public Sub __DataBindinghdnCntrlType(ByVal sender As Object, ByVal e As EventArgs)
         Dim item As RepeaterItem
         Dim hidden As HtmlInputHidden = CType(sender, HtmlInputHidden)
         item = CType(hidden.BindingContainer, RepeaterItem)
