@@ -41,7 +41,6 @@ Public Class EMR_OpVissitSumTemplate
         End If
     End Sub
     Sub LoadDepartment(ByVal Cmbtype As System.Web.UI.HtmlControls.HtmlSelect, Optional ByVal DefaultDp As String = "N")
-        Dim _localGenFun As New GenFunction
         Dim dt As New DataTable
         Dim _discBll As New DischargeSummaryBLL
         Try
@@ -60,8 +59,7 @@ Public Class EMR_OpVissitSumTemplate
                 Cmbtype.Value = ""
             End If
         Catch ex As Exception
-            Dim excpt As Exception = ex
-            _localGenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
+            _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
             dt.Dispose()
         Finally
             dt.Dispose()
@@ -76,19 +74,19 @@ Public Class EMR_OpVissitSumTemplate
         Dim visitsum As New OpVisitSummTempDto
         Dim _opBLL As New OpVisitSummaryBLL
         Try
-            If txtActTitle.Value.ToString.Trim = "" Or txtReqTitle.Value.ToString.Trim = "" Or txtSortOrdr.Value.ToString.Trim = "" Then
+            If txtActTitle.Value.Trim = "" Or txtReqTitle.Value.Trim = "" Or txtSortOrdr.Value.Trim = "" Then
                 RunScript("ShowError('Warning','Fill all mandatory fields')")
                 Exit Sub
             End If
             With visitsum
                 .OtnSlno = Val(hdnOtnSlno.Value)
-                .ClmnName = getClmName(txtActTitle.Value.ToString.Trim)
+                .ClmnName = getClmName(txtActTitle.Value.Trim)
                 Do While .OtnSlno = 0 AndAlso _opBLL.SearchColumnExist(.ClmnName)
                     .ClmnName = .ClmnName & "A"
                 Loop
                 .DpCode = CmbDept.Value.Trim
-                .Description = txtActTitle.Value.ToString.Trim
-                .DisplayDesc = txtReqTitle.Value.ToString.Trim
+                .Description = txtActTitle.Value.Trim
+                .DisplayDesc = txtReqTitle.Value.Trim
                 .SortOrder = Val(txtSortOrdr.Value)
                 .CntrlType = CmbCntrlType.Value
                 .TextType = IIf(CmbCntrlType.Value = "DT", "D", IIf(CmbCntrlType.Value = "NM", "N", "T"))
@@ -126,14 +124,14 @@ Public Class EMR_OpVissitSumTemplate
         Try
             If aDesc.Length > 1 Then
                 For index As Integer = 1 To aDesc.Length
-                    sNewDescText = Regex.Replace(aDesc(index - 1).ToString, "\d", "") 'To remove Numbers 
+                    sNewDescText = Regex.Replace(aDesc(index - 1), "\d", "") 'To remove Numbers 
                     sNewDescText = Regex.Replace(sNewDescText, "[^a-zA-Z0-9\d]", "") 'To remove special charactera
                     sNewDescText = Left(sNewDescText, 5)
                     sNewDesc = sNewDesc & sNewDescText
 
                 Next
             Else
-                sNewDesc = Regex.Replace(aDesc(0).ToString, "\d", "") 'To remove Numbers 
+                sNewDesc = Regex.Replace(aDesc(0), "\d", "") 'To remove Numbers 
                 sNewDesc = Regex.Replace(sNewDesc, "[^a-zA-Z0-9\d]", "") 'To remove special charactera 
             End If
             Dim lclmnname As String = Left(sNewDesc.ToUpper, 15)
@@ -206,7 +204,6 @@ Public Class EMR_OpVissitSumTemplate
 
 
         Catch ex As Exception
-            Dim _genFun As New GenFunction
             _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
         End Try
     End Sub
